@@ -36,7 +36,7 @@ Public Class ImportReceiveFromOrderTests
         html = Upload(shop, file, True)
         Assert.Equal(2, Regex.Matches(html, ">Dupplicate<").Count)
         Assert.Equal({prefix & "000001", prefix & "000002"}, Numbers(html))
-        Assert.Equal(2L, CLng(Sql("SELECT COUNT(*) FROM Document WHERE ShopID=@p0", shop)))
+        Assert.Equal(2L, DocumentCount(shop))
     End Sub
 
     <Fact>
@@ -44,7 +44,7 @@ Public Class ImportReceiveFromOrderTests
         Dim shop As Integer = NewShop()
         Dim html As String = Upload(shop, Line("PO-1", "INV-1", "TV1", "TM1", "1", "1") & Line("PO-1", "INV-1", "TV1", "NO-SUCH-MATERIAL", "1", "1"), True)
         Assert.Contains("ไม่พบรหัสสินค้าในระบบ.", html)
-        Assert.Equal(0L, CLng(Sql("SELECT COUNT(*) FROM Document WHERE ShopID=@p0", shop)))
+        Assert.Equal(0L, DocumentCount(shop))
     End Sub
 
     <Fact>
@@ -52,7 +52,7 @@ Public Class ImportReceiveFromOrderTests
         Dim shop As Integer = NewShop()
         Dim html As String = Upload(shop, Line("PO-1", "INV-1", "NO-SUCH-VENDOR", "TM1", "1", "1"), True)
         Assert.Contains("ไม่พบรหัสผู้จัดจำหน่ายในระบบ.", html)
-        Assert.Equal(0L, CLng(Sql("SELECT COUNT(*) FROM Document WHERE ShopID=@p0", shop)))
+        Assert.Equal(0L, DocumentCount(shop))
 
         html = Upload(shop, Line("PO-1", "INV-1", "NO-SUCH-VENDOR", "TM1", "1", "1"), False)
         Assert.Contains(">success.<", html)
@@ -63,7 +63,7 @@ Public Class ImportReceiveFromOrderTests
         Dim shop As Integer = NewShop()
         Dim html As String = Upload(shop, Line("PO-1", "INV-1", "TV1", "TM1", "1", "1") & Line("PO-2", "INV-2", "TV1", "TM1", "one", "1"), True)
         Assert.Contains("alert('!เกิดข้อผิลพลาดในการ Import File", html)
-        Assert.Equal(0L, CLng(Sql("SELECT COUNT(*) FROM Document WHERE ShopID=@p0", shop)))
+        Assert.Equal(0L, DocumentCount(shop))
     End Sub
 
     'A shop of its own with the header of its receive documents, and the vendors and materials the tests name.
@@ -99,6 +99,10 @@ Public Class ImportReceiveFromOrderTests
     'The receive numbers that the result table shows, in its order.
     Private Shared Function Numbers(html As String) As String()
         Return Regex.Matches(html, ">\s*(RO\d{4}/\d{6})\s*<").Select(Function(m) m.Groups(1).Value).ToArray()
+    End Function
+
+    Private Shared Function DocumentCount(shop As Integer) As Long
+        Return CLng(Sql("SELECT COUNT(*) FROM Document WHERE ShopID=@p0", shop))
     End Function
 
     Private Shared Function Sql(text As String, ParamArray values() As Object) As Object

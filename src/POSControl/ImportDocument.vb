@@ -53,11 +53,12 @@ Namespace POSMySQL.POSControl
                     docStatus = 11
                 Else
                     docStatus = 2
+                    Dim today As Date = Date.Today
                     'เลขที่เอกสารถัดไปของประเภทเอกสาร ร้าน ปีและเดือนนี้ ตามที่ GetDocumentNumber นับ
                     Query(objCnn, "INSERT INTO Document (ShopID, DocumentTypeID, DocumentNumber, DocumentYear, DocumentMonth, DocumentDate, StaffID, VendorCode, InvoiceNo)" & _
                           " SELECT @p0, @p1, IFNULL(MAX(DocumentNumber), 0) + 1, @p2, @p3, @p4, @p5, @p6, @p7 FROM Document" & _
                           " WHERE DocumentTypeID=@p1 AND ShopID=@p0 AND DocumentYear=@p2 AND DocumentMonth=@p3", _
-                          ShopID, ReceiveDocumentTypeID, Date.Today.Year, Date.Today.Month, Date.Today, StaffID, drInvoice("vendor_code"), invoiceNo)
+                          ShopID, ReceiveDocumentTypeID, today.Year, today.Month, today, StaffID, drInvoice("vendor_code"), invoiceNo)
                     documentID = Query(objCnn, "SELECT LAST_INSERT_ID()").Rows(0)(0)
                     Query(objCnn, "INSERT INTO DocDetail (DocumentID, ShopID, MaterialCode, Qty, Price) SELECT @p0, @p1, material_code, qty, price FROM " & TableName & _
                           " WHERE batch_no=@p2 AND invoice_no=@p3", documentID, ShopID, BatchNumber, invoiceNo)
