@@ -71,7 +71,7 @@ Partial Public Class Inventory_ImportReceiveFromOrder
 
                 Dim fileName As String = Path.GetFileName(FileUpload1.PostedFile.FileName)
                 Dim extension As String = Path.GetExtension(FileUpload1.PostedFile.FileName)
-                Dim filePath As String = Server.MapPath("~/App_Data/" & fileName)
+                Dim filePath As String = Server.MapPath("~/App_Data/" & CLRUtility.Utilitys.GenerateGUID.ToString & "_" & fileName)
 
                 If File.Exists(filePath) Then
                     System.IO.File.Delete(filePath)
@@ -162,6 +162,7 @@ Partial Public Class Inventory_ImportReceiveFromOrder
                             str.Append(" <td style=""text-align:center;background-color:#B60808;color:#fff;"">Fail.</td>")
                             str.Append(" <td style=""text-align:center;background-color:#B60808;color:#fff;"">-</td>")
                             str.Append(" <td style=""text-align:center;background-color:#B60808;color:#fff;"">-</td>")
+                            str.Append(" <td style=""text-align:center;background-color:#B60808;color:#fff;""></td>")
                         Else
                             Dim hrefPrinter As String = ""
                             If dt.Rows(rowi).Item("doc_status") = 2 Then ''Success
