@@ -70,7 +70,6 @@ Partial Public Class Inventory_ImportReceiveFromOrder
             If FileUpload1.HasFile Then
 
                 Dim fileName As String = Path.GetFileName(FileUpload1.PostedFile.FileName)
-                Dim extension As String = Path.GetExtension(FileUpload1.PostedFile.FileName)
                 Dim filePath As String = Server.MapPath("~/App_Data/" & CLRUtility.Utilitys.GenerateGUID.ToString & "_" & fileName)
 
                 If File.Exists(filePath) Then
@@ -80,7 +79,6 @@ Partial Public Class Inventory_ImportReceiveFromOrder
                     FileUpload1.SaveAs(filePath)
                 End If
 
-                Dim WhereExp As String = ""
                 Dim CratedocumentExp As String = ""
                 Dim batchnumber As String = ""
 
@@ -90,7 +88,7 @@ Partial Public Class Inventory_ImportReceiveFromOrder
 
                 batchnumber = CLRUtility.Utilitys.GenerateGUID.ToString
                 CratedocumentExp = "dummymaterialforcratedocument"
-                Dim dt As New DataTable
+                Dim dt As DataTable
                 Dim SQLExp As String = ""
                 Dim ObjParam As String = ""
 
@@ -133,7 +131,7 @@ Partial Public Class Inventory_ImportReceiveFromOrder
                 str.Append("</thead>")
                 str.Append("<tbody>")
 
-                SQLExp = "SELECT * FROM  log_receivedocument  where batch_no='" & batchnumber.ToString & "' order by po_date"
+                SQLExp = "SELECT * FROM  log_receivedocument  where batch_no='" & batchnumber & "' order by po_date"
                 dt = objDB.List(SQLExp, objCnn)
 
                 Dim bg As String
@@ -148,7 +146,7 @@ Partial Public Class Inventory_ImportReceiveFromOrder
 
                         Dim href As String
 
-                        href = "window.open('" & HttpUtility.JavaScriptStringEncode("ImportReceiveFromOrderDetail.aspx?tablename=" + CratedocumentExp.ToString + "&batchnumber=" + batchnumber.ToString + "&invoicenumber=" & HttpUtility.UrlEncode(ValueText(dt.Rows(rowi).Item("invoice_no"))) & "&DocumentTypeID=39" & ObjParam) & "','_blank','location=1,status=1,scrollbars=1,width=980,height=600')"
+                        href = "window.open('" & HttpUtility.JavaScriptStringEncode("ImportReceiveFromOrderDetail.aspx?tablename=" + CratedocumentExp + "&batchnumber=" + batchnumber + "&invoicenumber=" & HttpUtility.UrlEncode(ValueText(dt.Rows(rowi).Item("invoice_no"))) & "&DocumentTypeID=39" & ObjParam) & "','_blank','location=1,status=1,scrollbars=1,width=980,height=600')"
                         str.Append(" <td style=""text-align:left;background-color:" & bg & """><a href=""#"" onClick=""" & HttpUtility.HtmlAttributeEncode(href) & """>" & HttpUtility.HtmlEncode(ValueText(dt.Rows(rowi).Item("po_date"))) & "</a></td>")
 
                         str.Append(" <td style=""text-align:left;background-color:" & bg & """>" & HttpUtility.HtmlEncode(ValueText(dt.Rows(rowi).Item("po_no"))) & "</td>")
@@ -186,7 +184,7 @@ Partial Public Class Inventory_ImportReceiveFromOrder
                                 doc_no = GetDocumentNumber(objDB, objCnn, invenid, 39, CInt(dt.Rows(rowi).Item("documentid")), 1, 0)
 
                                 str.Append(" <td style=""text-align:center;background-color:#FCD209;color:#000;"">Dupplicate</td>")
-                                str.Append(" <td style=""text-align:center;background-color:#FCD209;color:#000;"">" & HttpUtility.HtmlEncode(doc_no.ToString) & "</td>")
+                                str.Append(" <td style=""text-align:center;background-color:#FCD209;color:#000;"">" & HttpUtility.HtmlEncode(doc_no) & "</td>")
                                 hrefPrinter = "window.open('" & HttpUtility.JavaScriptStringEncode("Report/CRReportReceiveOrder.aspx?DocumentID=" & HttpUtility.UrlEncode(ValueText(dt.Rows(rowi).Item("documentid"))) & "&DocumentShopID=" & HttpUtility.UrlEncode(ValueText(dt.Rows(rowi).Item("documentshopid"))) & "&selInvID=" & HttpUtility.UrlEncode(ValueText(dt.Rows(rowi).Item("documentshopid"))) & "&DocumentTypeID=39" & ObjParam) & "','_blank','location=1,status=1,scrollbars=1,width=980,height=600')"
                                 str.Append(" <td style=""text-align:center;background-color:#FCD209;color:#000;""><a href=""#"" onClick=""" & HttpUtility.HtmlAttributeEncode(hrefPrinter) & """><img src=""../images/icon/print.png""></a></td>")
                                 str.Append(" <td style=""text-align:center;background-color:#FCD209;color:#000;"">ตรวจสอบพบเลขที่ Invoice นี้มีการรับเข้าระบบเรียบร้อยแล้ว</td>")
@@ -224,7 +222,6 @@ Partial Public Class Inventory_ImportReceiveFromOrder
 
     Private Shared Function GetDocumentNumber(ByVal objDB As CDBUtil, ByVal objCnn As MySqlConnection, ByVal ShopID As Integer, ByVal DocumentTypeID As Integer, _
                                               ByVal DocumentID As Integer, ByVal LangID As Integer, ByVal YearType As Integer) As String
-        Dim strReturn As String
         Dim dtResult As DataTable
         Dim strSQL As String
         Dim IntDocNumber As Integer = 1000001
@@ -233,9 +230,7 @@ Partial Public Class Inventory_ImportReceiveFromOrder
         Dim strCurMonth As String
         Dim strDocNumber As String
         Dim dtType As DataTable
-        dtType = New DataTable
         dtType = GetDocumentType(objDB, objCnn, ShopID, DocumentTypeID, LangID)
-        dtResult = New DataTable
         'แสดงการตรวจสอบหมายเลขเอกสาร, กรณีเอกสารใหม่
         If DocumentID = 0 Then
             strSQL = "SELECT MAX(DocumentNumber) AS MaxNumber FROM Document WHERE DocumentTypeID=" & DocumentTypeID.ToString & " AND ShopID=" & ShopID.ToString & " AND DocumentYear=" & Date.Now.ToString("yyyy", cultureUS) & " AND DocumentMonth=" & Date.Now.Month.ToString
@@ -295,8 +290,7 @@ Partial Public Class Inventory_ImportReceiveFromOrder
             End If
 
         End If
-        strReturn = strDocNumber
-        Return strReturn
+        Return strDocNumber
     End Function
     Private Shared Function GetDocumentType(ByVal objDB As CDBUtil, ByVal objCnn As MySqlConnection, ByVal ShopID As Integer, ByVal DocumentTypeID As Integer, _
                                             ByVal LangID As Integer) As DataTable
