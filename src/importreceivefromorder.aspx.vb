@@ -79,7 +79,7 @@ Partial Public Class Inventory_ImportReceiveFromOrder
                     FileUpload1.SaveAs(filePath)
                 End If
 
-                Dim CratedocumentExp As String = ""
+                Dim tableName As String = ""
                 Dim batchnumber As String = ""
 
                 Dim invenid As Integer = CInt(Request.QueryString("InvenID"))
@@ -87,14 +87,14 @@ Partial Public Class Inventory_ImportReceiveFromOrder
 
 
                 batchnumber = CLRUtility.Utilitys.GenerateGUID.ToString
-                CratedocumentExp = "dummymaterialforcratedocument"
+                tableName = "dummymaterialforcratedocument"
                 Dim dt As DataTable
                 Dim SQLExp As String = ""
                 Dim ObjParam As String = ""
 
                 ObjParam = "&LangID=" & HttpUtility.UrlEncode(Request.QueryString("LangID")) & "&StaffID=" & HttpUtility.UrlEncode(Request.QueryString("StaffID")) & "&StaffRoleID=" & HttpUtility.UrlEncode(Request.QueryString("StaffRoleID")) & "&InvenID=" & HttpUtility.UrlEncode(Request.QueryString("InvenID"))
 
-                ImportDocument.AutoCreateReceiveOrderFromTextFile(objDB, objCnn, batchnumber, CratedocumentExp, filePath, fileName, invenid, staffID, Me.ckb_validate_vendor.Checked)
+                ImportDocument.AutoCreateReceiveOrderFromTextFile(objDB, objCnn, batchnumber, tableName, filePath, fileName, invenid, staffID, Me.ckb_validate_vendor.Checked)
 
                 Dim str As New StringBuilder
                 str.Append(" <table class=""adminlist"" cellspacing=""1"">")
@@ -146,7 +146,7 @@ Partial Public Class Inventory_ImportReceiveFromOrder
 
                         Dim href As String
 
-                        href = "window.open('" & HttpUtility.JavaScriptStringEncode("ImportReceiveFromOrderDetail.aspx?tablename=" + CratedocumentExp + "&batchnumber=" + batchnumber + "&invoicenumber=" & HttpUtility.UrlEncode(ValueText(dt.Rows(rowi).Item("invoice_no"))) & "&DocumentTypeID=39" & ObjParam) & "','_blank','location=1,status=1,scrollbars=1,width=980,height=600')"
+                        href = "window.open('" & HttpUtility.JavaScriptStringEncode("ImportReceiveFromOrderDetail.aspx?tablename=" + tableName + "&batchnumber=" + batchnumber + "&invoicenumber=" & HttpUtility.UrlEncode(ValueText(dt.Rows(rowi).Item("invoice_no"))) & "&DocumentTypeID=39" & ObjParam) & "','_blank','location=1,status=1,scrollbars=1,width=980,height=600')"
                         str.Append(" <td style=""text-align:left;background-color:" & bg & """><a href=""#"" onClick=""" & HttpUtility.HtmlAttributeEncode(href) & """>" & HttpUtility.HtmlEncode(ValueText(dt.Rows(rowi).Item("po_date"))) & "</a></td>")
 
                         str.Append(" <td style=""text-align:left;background-color:" & bg & """>" & HttpUtility.HtmlEncode(ValueText(dt.Rows(rowi).Item("po_no"))) & "</td>")
@@ -225,7 +225,7 @@ Partial Public Class Inventory_ImportReceiveFromOrder
         Dim dtResult As DataTable
         Dim strSQL As String
         Dim IntDocNumber As Integer = 1000001
-        Dim cultureUS = System.Globalization.CultureInfo.InvariantCulture
+        Dim cultureInvariant = System.Globalization.CultureInfo.InvariantCulture
         Dim intCurYear As Integer
         Dim strCurMonth As String
         Dim strDocNumber As String
@@ -233,14 +233,14 @@ Partial Public Class Inventory_ImportReceiveFromOrder
         dtType = GetDocumentType(objDB, objCnn, ShopID, DocumentTypeID, LangID)
         'แสดงการตรวจสอบหมายเลขเอกสาร, กรณีเอกสารใหม่
         If DocumentID = 0 Then
-            strSQL = "SELECT MAX(DocumentNumber) AS MaxNumber FROM Document WHERE DocumentTypeID=" & DocumentTypeID.ToString & " AND ShopID=" & ShopID.ToString & " AND DocumentYear=" & Date.Now.ToString("yyyy", cultureUS) & " AND DocumentMonth=" & Date.Now.Month.ToString
+            strSQL = "SELECT MAX(DocumentNumber) AS MaxNumber FROM Document WHERE DocumentTypeID=" & DocumentTypeID.ToString & " AND ShopID=" & ShopID.ToString & " AND DocumentYear=" & Date.Now.ToString("yyyy", cultureInvariant) & " AND DocumentMonth=" & Date.Now.Month.ToString
             dtResult = objDB.List(strSQL, objCnn)
             'หาค่าหมายเลขเอกสาร
             If IsNumeric(dtResult.Rows(0).Item("MaxNumber")) = True Then
                 IntDocNumber = CInt(dtResult.Rows(0).Item("MaxNumber") + 1 + 1000000)
             End If
             'หาเดือน/ปี ปัจจุบัน
-            intCurYear = CInt(Date.Now.ToString("yyyy", cultureUS))
+            intCurYear = CInt(Date.Now.ToString("yyyy", cultureInvariant))
             If YearType = 1 Then
                 intCurYear = intCurYear + 543
             End If

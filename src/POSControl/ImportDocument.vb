@@ -10,7 +10,7 @@ Namespace POSMySQL.POSControl
         'doc_status: 2 สำเร็จ, 11 ไม่พบรหัสสินค้า, 22 ไม่พบรหัสผู้จัดจำหน่าย, 33 invoice นี้รับเข้าแล้ว
         Public Shared Sub AutoCreateReceiveOrderFromTextFile(ByVal objDB As CDBUtil, ByVal objCnn As MySqlConnection, ByVal BatchNumber As String, ByVal TableName As String, _
                                                              ByVal FilePath As String, ByVal FileName As String, ByVal ShopID As Integer, ByVal StaffID As Integer, ByVal ValidateVendor As Boolean)
-            Dim cultureUS = CultureInfo.InvariantCulture
+            Dim cultureInvariant = CultureInfo.InvariantCulture
             Dim lineValues As New List(Of Object())
             Dim lineNo As Integer = 0
             For Each strLine As String In File.ReadAllLines(FilePath, Encoding.UTF8)
@@ -20,10 +20,10 @@ Namespace POSMySQL.POSControl
                 Dim poDate, invoiceDate As Date
                 Dim qty, price As Decimal
                 If fields.Length < 9 OrElse _
-                   Not Date.TryParseExact(fields(1).Trim, "yyyy-MM-dd", cultureUS, DateTimeStyles.None, poDate) OrElse _
-                   Not Date.TryParseExact(fields(3).Trim, "yyyy-MM-dd", cultureUS, DateTimeStyles.None, invoiceDate) OrElse _
-                   Not Decimal.TryParse(fields(7).Trim, NumberStyles.Number, cultureUS, qty) OrElse _
-                   Not Decimal.TryParse(fields(8).Trim, NumberStyles.Number, cultureUS, price) Then
+                   Not Date.TryParseExact(fields(1).Trim, "yyyy-MM-dd", cultureInvariant, DateTimeStyles.None, poDate) OrElse _
+                   Not Date.TryParseExact(fields(3).Trim, "yyyy-MM-dd", cultureInvariant, DateTimeStyles.None, invoiceDate) OrElse _
+                   Not Decimal.TryParse(fields(7).Trim, NumberStyles.Number, cultureInvariant, qty) OrElse _
+                   Not Decimal.TryParse(fields(8).Trim, NumberStyles.Number, cultureInvariant, price) Then
                     Throw New FormatException("Line " & lineNo & " cannot be read: " & strLine)
                 End If
                 lineValues.Add(New Object() {BatchNumber, FileName, fields(0).Trim, poDate, fields(2).Trim, invoiceDate, fields(4).Trim, fields(5).Trim, fields(6).Trim, qty, price})
