@@ -165,7 +165,7 @@ Partial Public Class Inventory_ImportReceiveFromOrder
                             Dim hrefPrinter As String = ""
                             If dt.Rows(rowi).Item("doc_status") = 2 Then ''Success
                                 str.Append(" <td style=""text-align:center;background-color:#fff;"">success.</td>")
-                                doc_no = GetDocumentNumber(objDB, objCnn, invenid, 39, CInt(dt.Rows(rowi).Item("documentid")), 1, 0)
+                                doc_no = GetDocumentNumber(objDB, objCnn, invenid, ImportDocument.ReceiveDocumentTypeID, CInt(dt.Rows(rowi).Item("documentid")), 1, 0)
                                 str.Append(" <td style=""text-align:center;background-color:#fff;"">" & HttpUtility.HtmlEncode(doc_no) & " </td>")
                                 hrefPrinter = "window.open('" & HttpUtility.JavaScriptStringEncode("Report/CRReportReceiveOrder.aspx?DocumentID=" & HttpUtility.UrlEncode(ValueText(dt.Rows(rowi).Item("documentid"))) & "&DocumentShopID=" & HttpUtility.UrlEncode(ValueText(dt.Rows(rowi).Item("documentshopid"))) & "&selInvID=" & HttpUtility.UrlEncode(ValueText(dt.Rows(rowi).Item("documentshopid"))) & "&DocumentTypeID=39" & ObjParam) & "','_blank','location=1,status=1,scrollbars=1,width=980,height=600')"
                                 str.Append(" <td style=""text-align:center;background-color:#fff;""><a href=""#"" onClick=""" & HttpUtility.HtmlAttributeEncode(hrefPrinter) & """><img src=""../images/icon/print.png""></a></td>")
@@ -181,7 +181,7 @@ Partial Public Class Inventory_ImportReceiveFromOrder
                                 str.Append(" <td style=""text-align:center;background-color:#B60808;color:#fff;"">-</td>")
                                 str.Append(" <td style=""text-align:center;background-color:#B60808;color:#fff;"">ไม่พบรหัสผู้จัดจำหน่ายในระบบ.</td>")
                             ElseIf dt.Rows(rowi).Item("doc_status") = 33 Then ''dupplicate
-                                doc_no = GetDocumentNumber(objDB, objCnn, invenid, 39, CInt(dt.Rows(rowi).Item("documentid")), 1, 0)
+                                doc_no = GetDocumentNumber(objDB, objCnn, invenid, ImportDocument.ReceiveDocumentTypeID, CInt(dt.Rows(rowi).Item("documentid")), 1, 0)
 
                                 str.Append(" <td style=""text-align:center;background-color:#FCD209;color:#000;"">Dupplicate</td>")
                                 str.Append(" <td style=""text-align:center;background-color:#FCD209;color:#000;"">" & HttpUtility.HtmlEncode(doc_no) & "</td>")

@@ -2,7 +2,7 @@ Namespace POSMySQL.POSControl
 
     Public Class ImportDocument
 
-        Private Const ReceiveDocumentTypeID As Integer = 39
+        Public Const ReceiveDocumentTypeID As Integer = 39
 
         'นำเข้าใบรับสินค้าจากไฟล์ข้อความ UTF-8: หนึ่งบรรทัดต่อสินค้า คั่นด้วย Tab ตามลำดับ
         'po_no, po_date, invoice_no, invoice_date, vendor_code, vendor_name, material_code, qty, price (วันที่แบบ yyyy-MM-dd)
